@@ -12,6 +12,13 @@ Module Aiuti
         Loop
     End Sub
 
+    'chiude le form rimaste aperte da un test
+    Sub ChiudiLeForm()
+        For Each Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Form.Dispose()
+        Next
+    End Sub
+
     'un campo privato della form
     Function Campo(ByVal Oggetto As Object, ByVal Nome As String) As Object
         Return Oggetto.GetType().GetField(Nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Oggetto)

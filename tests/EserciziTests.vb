@@ -1,11 +1,8 @@
 Public Class EserciziTests
     Implements IDisposable
 
-    'chiude le form rimaste aperte da un test
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each Form As Form In Application.OpenForms.Cast(Of Form).ToList()
-            Form.Dispose()
-        Next
+        ChiudiLeForm()
     End Sub
 
     <Fact>

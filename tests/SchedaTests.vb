@@ -3,9 +3,7 @@ Public Class SchedaTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Global.PariEDispari.My.MySettings.Default.MinuscoloMaiuscoloCorsivo = 0
-        For Each Form As Form In Application.OpenForms.Cast(Of Form).ToList()
-            Form.Dispose()
-        Next
+        ChiudiLeForm()
     End Sub
 
     'un esercizio della linea dei numeri con una risposta sbagliata e una giusta,

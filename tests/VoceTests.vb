@@ -3,9 +3,7 @@ Public Class VoceTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Global.PariEDispari.My.MySettings.Default.UtilizzaSintesiVocale = False
-        For Each Form As Form In Application.OpenForms.Cast(Of Form).ToList()
-            Form.Dispose()
-        Next
+        ChiudiLeForm()
     End Sub
 
     'la lettura di espeak-ng in corso, con il suo testo
