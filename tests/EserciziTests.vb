@@ -71,6 +71,31 @@ Public Class EserciziTests
         Assert.Equal(1, Esatti(Form))
     End Sub
 
+    'un generatore che dopo troppe estrazioni si ferma, invece di far girare un ciclo per sempre
+    Private Class RandomContato
+        Inherits Random
+        Private Quante As Integer
+
+        Public Overrides Function [Next](ByVal Massimo As Integer) As Integer
+            Quante += 1
+            If Quante > 100000 Then Throw New TimeoutException()
+            Return MyBase.Next(Massimo)
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub LaLineaDeiNumeriFinoA100MostraAncheLeRisposteSopra92()
+        Dim Form As FormEs01 = ApriEsercizi(3, 100)
+        Form.GetType().GetField("MioRandom", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Form, New RandomContato)
+        FinoA(Form, Function() Campo(Form, "NumeroEsatto") > 92)
+        Form.Timer21.Stop()
+        Form.GetType().GetMethod("Timer21_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, {Nothing, EventArgs.Empty})
+        Dim Etichette As List(Of String) = Campo(Form.AxShockwaveFlash1, "Variabili")
+        Dim Esatto As Integer = Campo(Form, "NumeroEsatto")
+        Assert.Contains(Etichette, Function(v) v.EndsWith(" = " & Esatto))
+        Assert.True(CInt(Etichette(20).Split("="c)(1)) <= 99)
+    End Sub
+
     <Fact>
     Public Sub IDadiSiGiudicanoSullaSommaDelFilmato()
         Dim Form As FormEs01 = ApriEsercizi(4)
