@@ -1120,9 +1120,14 @@ Public Class FormEs01
         ' QuantiEserciziCompletati goes up, because that counter is the row of the exercise in
         ' progress.
         ArchivioPerStampa(QuantiEserciziCompletati, 2) = (Tempo \ 60).ToString & Chr(34) & (Tempo Mod 60).ToString & "'"
-        ' From here on, the next exercise writes into the next row of ArchivioPerStampa, which has
-        ' rows 0 to 100.
+        ' From here on, the next exercise writes into the next row of ArchivioPerStampa. When its
+        ' rows are all used, it is copied into an archive with 100 rows more.
         QuantiEserciziCompletati = QuantiEserciziCompletati + 1
+        If QuantiEserciziCompletati > ArchivioPerStampa.GetUpperBound(0) Then
+            Dim NuovoArchivio(QuantiEserciziCompletati + 100, 2) As String
+            Array.Copy(ArchivioPerStampa, NuovoArchivio, ArchivioPerStampa.Length)
+            ArchivioPerStampa = NuovoArchivio
+        End If
         PulsanteAvanti.Focus()
     End Sub
 
@@ -1196,8 +1201,12 @@ Public Class FormEs01
                 clsOO_Testo.ScriviTesto("", 0)
             Next
         Catch ex As Exception
+            ' Writing stopped half way: the user is told, and the hidden document is closed
+            ' without saving the PDF.
+            MsgBox("La scheda non è stata scritta: " & ex.Message, MsgBoxStyle.Critical, Title:="Azione annullata")
+            If SePdf Then clsOO_Testo.ChiudiDocumento()
+            Return
         End Try
-        ' SalvaPDF and ChiudiDocumento run even when writing stopped on an exception caught above.
         If SePdf Then
             clsOO_Testo.SalvaPDF()
             clsOO_Testo.ChiudiDocumento()
@@ -1233,6 +1242,9 @@ Public Class FormEs01
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+        ' While the dice movie has not sent its throw yet, the answer is not known: the click is
+        ' ignored.
+        If CalcolaDadi Then Exit Sub
         ' For the two-button exercises NumeroEsatto means "which button is right": 1 is Button1
         ' and 2 is Button2. For the number-entry exercises it is the number to type. Each
         ' CreaProblema sets it in the matching sense.
@@ -1255,6 +1267,7 @@ Public Class FormEs01
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
+        If CalcolaDadi Then Exit Sub
         If NumeroEsatto = 2 Then
             Timer1.Stop()
             ArchivioPerStampa(QuantiEserciziCompletati, 0) = ArchivioPerStampa(QuantiEserciziCompletati, 0) & sender.text & " "
