@@ -1361,18 +1361,18 @@ Public Class FormEs01
             Next
         Else
             ' Outside the 0 to 20 case, the number line shows 21 consecutive numbers starting at
-            ' NumeroEsatto - rangeon5. With rangeon5 between 0 and 20, the answer lands on
-            ' ctrl(rangeon5). For example NumeroEsatto = 50 and rangeon5 = 6 show 44 on ctrl0
+            ' NumeroEsatto - Scostamento. With Scostamento between 0 and 20, the answer lands on
+            ' ctrl(Scostamento). For example NumeroEsatto = 50 and Scostamento = 6 show 44 on ctrl0
             ' through 64 on ctrl20, with 50 on ctrl6.
-            Dim rangeon5 As Integer = MioRandom.Next(21)
+            Dim Scostamento As Integer = MioRandom.Next(21)
             ' A new offset is drawn until the first shown number is not negative and the first
             ' number + 21 is not above 99. Offsets up to 20 meet this for every answer up to 98.
-            Do While (NumeroEsatto - rangeon5 < 0) Or (NumeroEsatto - rangeon5 + 21 > 99)
-                rangeon5 = MioRandom.Next(21)
+            Do While (NumeroEsatto - Scostamento < 0) Or (NumeroEsatto - Scostamento + 21 > 99)
+                Scostamento = MioRandom.Next(21)
             Loop
             For i As Integer = 0 To 20
                 AxShockwaveFlash1.SetVariable("ctrl" & i.ToString.Trim & ".numero", _
-                                              (i + (NumeroEsatto - rangeon5)).ToString.Trim)
+                                              (i + (NumeroEsatto - Scostamento)).ToString.Trim)
             Next i
         End If
 
