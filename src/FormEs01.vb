@@ -1194,7 +1194,7 @@ Public Class FormEs01
                 clsOO_Testo.ScriviTesto(ArchivioPerStampa(i, 0), 0)
                 ' Appending "" turns a row with no entry into an empty string, so the Errori line
                 ' is written only for exercises that had wrong tries.
-                If CStr(ArchivioPerStampa(i, 1) & "").Trim > "" Then
+                If (ArchivioPerStampa(i, 1) & "").Trim > "" Then
                     clsOO_Testo.ScriviTesto("Errori:  " & ArchivioPerStampa(i, 1), 0)
                 End If
                 clsOO_Testo.ScriviTesto("Tempo:  " & ArchivioPerStampa(i, 2), 0)
